@@ -1,0 +1,3 @@
+Public Class MsgForm
+
+End Class
