@@ -69,3 +69,11 @@ Module Steps
         Return If(File.Exists(log), File.ReadAllLines(log), New String() {})
     End Function
 End Module
+
+Module MacroLines
+    ' The lines that member n's "New Sctn" writes, up to the next section or framework.
+    Public Function Section(ByVal mac() As String, ByVal n As Integer) As String()
+        Dim start As Integer = mac.Select(Function(l, i) If(l = "New Sctn", i, -1)).Where(Function(i) i >= 0).ElementAt(n - 1) + 1
+        Return mac.Skip(start).TakeWhile(Function(l) l <> "New Sctn" And Not l.StartsWith("New FRMW")).ToArray()
+    End Function
+End Module
