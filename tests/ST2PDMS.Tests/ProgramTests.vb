@@ -10,6 +10,19 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
+    Public Sub AboutShowsTypeVersionAndSerial()
+        General.ReadProductIni()
+        CallPrivate(General.about, "_frmAbout_Load", Nothing, Nothing)
+        Assert.Equal("Translator 1.0", General.about.Label2.Text)
+        Assert.Equal("Serial No: 35567", General.about.SrNo.Text)
+    End Sub
+
+    <Fact>
+    Public Sub HelpOpensTheShippedManual()
+        Assert.True(File.Exists(General.app + "\Manuals\STPRO2PDMS.pdf"))
+    End Sub
+
+    <Fact>
     Public Sub DialogFieldsFollowTheModelName()
         Dim form As _StPro2PDMS = Dialog("fields", "FINISH")
         Assert.EndsWith("\fields.mac", form.MacFileName.Text)
@@ -49,6 +62,10 @@ Public Class ProgramTests
             ' Nothing listens on the licence port of this machine while the tests run.
             General.LicenseServer = "localhost"
             Assert.StartsWith("Error, Not able to contact remote machine localhost. Possible causes are", General.License.CheckLicense(General.Product, General.pcode))
+            ' Renew / Repair Activation Key asks for the product key first and shows the failure.
+            Answering(Sub() General.Install.ShowDialog())
+            Assert.StartsWith("Not able to contact remote machine localhost.", Messages.Single())
+            Assert.False(General.Install.Visible)
         Finally
             General.LicenseServer = server
         End Try
