@@ -145,10 +145,7 @@ Public Class _ReadStPro
         sctn.index = m
         For i As Integer = 1 To 2
             Dim j As Integer = DecodeInteger(w(i))
-            If Not Defined(nodes, j) Then
-                ShowError("Joint", w(i), "Member Incidences")
-                Return False
-            End If
+            If Not Defined({j}, nodes, "Joint", "Member Incidences") Then Return False
             ' The member's own copy of the joint, which ApplyOffset moves.
             Dim pos As _Position = If(i = 1, sctn.ixs, sctn.ixe)
             pos.x = nodes(j).x
@@ -168,10 +165,7 @@ Public Class _ReadStPro
         Dim shell As New _Shells
         For i As Integer = 1 To Math.Min(UBound(w), 4)
             shell.Jtnum(i - 1) = DecodeInteger(w(i))
-            If Not Defined(nodes, shell.Jtnum(i - 1)) Then
-                ShowError("Joint", w(i), "Element Incidences")
-                Return False
-            End If
+            If Not Defined({shell.Jtnum(i - 1)}, nodes, "Joint", "Element Incidences") Then Return False
         Next
         shell.FlagQuadrilat = UBound(w) >= 4
         If e > UBound(shells) Then ReDim Preserve shells(e)
@@ -185,11 +179,8 @@ Public Class _ReadStPro
     Private Function ReadThickness(ByVal w() As String) As Boolean
         Dim k As Integer = 0
         Dim list As List(Of Integer) = ReadList(w, k, ShellArray, numshells)
+        If Not Defined(list, shells, "Element", "Element Property") Then Return False
         For Each e As Integer In list
-            If Not Defined(shells, e) Then
-                ShowError("Element", CStr(e), "Element Property")
-                Return False
-            End If
             If Left(w(k), 2) = "TH" Then shells(e).Thickness = DecodeLength(w(k + 1))
         Next
         Return True
@@ -198,11 +189,8 @@ Public Class _ReadStPro
     Private Function ReadSupport(ByVal w() As String) As Boolean
         Dim k As Integer = 0
         Dim list As List(Of Integer) = ReadList(w, k, NodesArray, numnodes)
+        If Not Defined(list, nodes, "Joint", "Supports") Then Return False
         For Each j As Integer In list
-            If Not Defined(nodes, j) Then
-                ShowError("Joint", CStr(j), "Supports")
-                Return False
-            End If
             nodes(j).Fixity = Rest(w, k)
         Next
         Return True
@@ -211,7 +199,7 @@ Public Class _ReadStPro
     Private Function ReadProperty(ByVal w() As String) As Boolean
         Dim k As Integer = 0
         Dim list As List(Of Integer) = ReadList(w, k, sctnArray, numsctns)
-        If Not Members(list) Then Return False
+        If Not Defined(list, sections, "Member") Then Return False
         Dim spec As String = w(k)
         Dim prop As String = Rest(w, k + 1)
         For Each m As Integer In list
@@ -293,7 +281,7 @@ Public Class _ReadStPro
         Dim k As Integer = 2
         If Key(w, 2, "MEMBER") Then k = 3
         Dim list As List(Of Integer) = ReadList(w, k, sctnArray, numsctns)
-        If Not Members(list) Then Return False
+        If Not Defined(list, sections, "Member") Then Return False
         For Each m As Integer In list
             sections(m).Beta = Convert.ToDouble(w(1))
         Next
@@ -303,7 +291,7 @@ Public Class _ReadStPro
     Private Function ReadRelease(ByVal w() As String) As Boolean
         Dim k As Integer = 0
         Dim list As List(Of Integer) = ReadList(w, k, sctnArray, numsctns)
-        If Not Members(list) Then Return False
+        If Not Defined(list, sections, "Member") Then Return False
         For Each m As Integer In list
             If w(k) = "START" Or w(k) = "BOTH" Then sections(m).SRlease = Rest(w, k + 1)
             If w(k) = "END" Or w(k) = "BOTH" Then sections(m).ERlease = Rest(w, k + 1)
@@ -313,7 +301,7 @@ Public Class _ReadStPro
 
     Private Function ReadTruss(ByVal w() As String) As Boolean
         Dim list As List(Of Integer) = ReadList(w, 0, sctnArray, numsctns)
-        If Not Members(list) Then Return False
+        If Not Defined(list, sections, "Member") Then Return False
         For Each m As Integer In list
             sections(m).Truss = 1
         Next
@@ -324,7 +312,7 @@ Public Class _ReadStPro
     Private Function ReadOffset(ByVal w() As String) As Boolean
         Dim k As Integer = 0
         Dim list As List(Of Integer) = ReadList(w, k, sctnArray, numsctns)
-        If Not Members(list) Then Return False
+        If Not Defined(list, sections, "Member") Then Return False
         Dim d(2) As Double
         Dim i As Integer = k + 1
         If i <= UBound(w) AndAlso w(i) = "LOCAL" Then i = i + 1
@@ -372,18 +360,19 @@ Public Class _ReadStPro
         Return list
     End Function
 
-    Private Function Members(ByVal list As List(Of Integer)) As Boolean
-        For Each m As Integer In list
-            If Not Defined(sections, m) Then
-                ShowError("Member", CStr(m))
+    'Shows the first number of the list that arr does not define, as a Block reference in content
+    Private Function Defined(ByVal list As IEnumerable(Of Integer), ByVal arr As Array, ByVal Block As String, Optional ByVal content As String = "") As Boolean
+        For Each n As Integer In list
+            If n <= 0 OrElse n > arr.GetUpperBound(0) OrElse arr.GetValue(n) Is Nothing Then
+                If content = "" Then
+                    ShowError(Block, CStr(n))
+                Else
+                    ShowError(Block, CStr(n), content)
+                End If
                 Return False
             End If
         Next
         Return True
-    End Function
-
-    Private Function Defined(ByVal arr As Array, ByVal n As Integer) As Boolean
-        Return n > 0 AndAlso n <= arr.GetUpperBound(0) AndAlso Not arr.GetValue(n) Is Nothing
     End Function
 
     'The words from w(k) on, as one string
