@@ -121,8 +121,7 @@ Public Class _ReadStPro
         Dim y As Double = DecodeLength(w(2))
         Dim z As Double = 0
         If UBound(w) >= 3 Then z = DecodeLength(w(3))
-        If j > UBound(nodes) Then ReDim Preserve nodes(j)
-        nodes(j) = New _JtCoord
+        Keep(nodes, NodesArray, numnodes, j, New _JtCoord)
         nodes(j).index = CStr(j)
         nodes(j).x = x
         ' East, north, up: a Y-up model's -z is north (0 - z keeps a zero positive).
@@ -133,9 +132,6 @@ Public Class _ReadStPro
             nodes(j).y = 0 - z
             nodes(j).z = y
         End If
-        numnodes = numnodes + 1
-        ReDim Preserve NodesArray(numnodes)
-        NodesArray(numnodes) = j
         Return True
     End Function
 
@@ -152,11 +148,7 @@ Public Class _ReadStPro
             pos.y = nodes(j).y
             pos.z = nodes(j).z
         Next
-        If m > UBound(sections) Then ReDim Preserve sections(m)
-        sections(m) = sctn
-        numsctns = numsctns + 1
-        ReDim Preserve sctnArray(numsctns)
-        sctnArray(numsctns) = m
+        Keep(sections, sctnArray, numsctns, m, sctn)
         Return True
     End Function
 
@@ -168,11 +160,7 @@ Public Class _ReadStPro
             If Not Defined({shell.Jtnum(i - 1)}, nodes, "Joint", "Element Incidences") Then Return False
         Next
         shell.FlagQuadrilat = UBound(w) >= 4
-        If e > UBound(shells) Then ReDim Preserve shells(e)
-        shells(e) = shell
-        numshells = numshells + 1
-        ReDim Preserve ShellArray(numshells)
-        ShellArray(numshells) = e
+        Keep(shells, ShellArray, numshells, e, shell)
         Return True
     End Function
 
@@ -329,6 +317,15 @@ Public Class _ReadStPro
         Next
         Return True
     End Function
+
+    'Puts item at arr(n) and n at the end of order, the numbers in input order
+    Private Sub Keep(Of T)(ByRef arr() As T, ByRef order() As Integer, ByRef count As Integer, ByVal n As Integer, ByVal item As T)
+        If n > UBound(arr) Then ReDim Preserve arr(n)
+        arr(n) = item
+        count = count + 1
+        ReDim Preserve order(count)
+        order(count) = n
+    End Sub
 
     'Reads a list such as 1 3 TO 7, 1 TO 10 BY 2 or ALL from w(k) on, leaving k at the word after it
     Private Function ReadList(ByVal w() As String, ByRef k As Integer, ByVal all() As Integer, ByVal count As Integer) As List(Of Integer)
