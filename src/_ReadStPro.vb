@@ -191,7 +191,11 @@ Public Class _ReadStPro
         Dim spec As String = w(k)
         Dim prop As String = Rest(w, k + 1)
         For Each m As Integer In list
-            Dim sctn As _Section = sections(m)
+            ' A later property line replaces what an earlier one gave the member; what other blocks gave it stays.
+            Dim old As _Section = sections(m)
+            Dim sctn As New _Section With {.index = m, .ixs = old.ixs, .ixe = old.ixe, .Soff = old.Soff, .eoff = old.eoff,
+                                           .Beta = old.Beta, .Truss = old.Truss, .SRlease = old.SRlease, .ERlease = old.ERlease}
+            sections(m) = sctn
             If spec = "TABLE" Or spec = "TA" Then
                 SetTable(sctn, w, k)
             ElseIf spec = "UPTABLE" Then

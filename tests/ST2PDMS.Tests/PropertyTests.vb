@@ -25,4 +25,13 @@ Public Class PropertyTests
                       "The Japanese standard sections are not transfered.",
                       "SPREF corresponding to STAAD.Pro Japanese Section 7 with name H300 is not available."}, LogLines())
     End Sub
+
+    <Fact>
+    Public Sub ALaterPropertyLineReplacesTheEarlierOne()
+        Dim mac() As String = Transfer("reprops", Frame & "MEMBER PROPERTY AMERICAN" & vbLf &
+            "1 PRIS YD 0.3 ZD 0.2" & vbLf & "2 TABLE T W12X26" & vbLf &
+            "MEMBER PROPERTY AMERICAN" & vbLf & "1 2 TABLE ST W12X26" & vbLf & "FINISH")
+        Assert.Equal({"Bangle 90", "spref /AISC-SPEC/W12X26"}, Section(mac, 1).Skip(2).ToArray())
+        Assert.Equal({"spref /AISC-SPEC/W12X26"}, Section(mac, 2).Skip(2).ToArray())
+    End Sub
 End Class
