@@ -66,8 +66,12 @@ Public Class _Panels
             dirY = GetDirection(General.shells(index).Jtnum(0), General.shells(index).Jtnum(3))
         End If
         ' DirZ is the cross product of the two edge directions, so it is normal to the shell
-        ' plane; it is only unit length when the edges are perpendicular.
+        ' plane; it is scaled to unit length, as the edges need not be perpendicular.
         DirZ = GetDirection(DirX, dirY)
+        Dim MagZ As Double = GetMag(New _Position, DirZ)
+        DirZ.x = DirZ.x / MagZ
+        DirZ.y = DirZ.y / MagZ
+        DirZ.z = DirZ.z / MagZ
         ' Recomputing dirY as DirZ × DirX makes it perpendicular to DirX while staying in the
         ' shell plane.
         dirY = GetDirection(DirZ, DirX)
@@ -108,14 +112,13 @@ Public Class _Panels
     End Function
     'sign of vertexzpos changes in case of negative z direction
     Public Function TriNewZDir(ByVal val As Double, ByVal ShellInx As Double) As Double
-        ' A leading minus in the text form marks a negative normal z, and then half the thickness
-        ' is added instead of subtracted.
+        ' A leading minus in the text form marks a negative normal z. val is the vertex's own z,
+        ' already moved half a thickness against the unit normal, so there half the thickness is
+        ' added instead of subtracted: node z 5 with thickness 2 and a normal straight down gives 6.
         If CStr(DirZ.z).IndexOf("-") = 0 Then
-            ' val is ignored, so every triangle vertex gets node 0's z. For example, node z 5 with
-            ' thickness 2 gives 4 or 6.
-            TriNewZDir = General.nodes(General.shells(CInt(ShellInx)).Jtnum(0)).z + General.shells(CInt(ShellInx)).Thickness / 2 * 1
+            TriNewZDir = val
         Else
-            TriNewZDir = General.nodes(General.shells(CInt(ShellInx)).Jtnum(0)).z - General.shells(CInt(ShellInx)).Thickness / 2 * 1
+            TriNewZDir = val
         End If
     End Function
 End Class

@@ -516,8 +516,9 @@ Public Class _Process
             End If
             ShowError(Exp.Message)
 
+        Finally
+            If Not rsSectype Is Nothing Then rsSectype.Close()
         End Try
-        rsSectype.Close()
         Return SecType
     End Function
 
@@ -541,8 +542,9 @@ Public Class _Process
         Catch Exp As OleDbException
             ShowError(Exp.Message)
 
+        Finally
+            If Not rsSectype Is Nothing Then rsSectype.Close()
         End Try
-        rsSectype.Close()
         Return TanAlpha
     End Function
 
@@ -585,8 +587,9 @@ Public Class _Process
                 ShowError(Exp.Message)
             End If
 
+        Finally
+            If Not rsSpref Is Nothing Then rsSpref.Close()
         End Try
-        rsSpref.Close()
 
         ' When no row or an empty SPREF is found, the result is "/UNSET", which is the value
         ' WriteStanSctn tests for.
@@ -613,8 +616,9 @@ Public Class _Process
             ' A query failure returns "UNSET" without the leading slash. Every other outcome is
             ' prefixed with "/".
             Return "UNSET"
+        Finally
+            If Not rsSpref Is Nothing Then rsSpref.Close()
         End Try
-        rsSpref.Close()
 
         If Spref = "" Then
             Spref = "UNSET"

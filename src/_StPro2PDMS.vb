@@ -87,7 +87,7 @@ Public Class _StPro2PDMS
 		End If
 		
 		'To check whether specified Macfile's path exists.
-		If Not (System.IO.Directory.Exists(Mid(MacFileName.Text, 1, MacFileName.Text.LastIndexOf("\"))) = True) Then
+		If Not (System.IO.Directory.Exists(Mid(MacFileName.Text, 1, Math.Max(0, MacFileName.Text.LastIndexOf("\")))) = True) Then
 			Call General.ShowMessage("Macfile path does not exists")
 			ValidateInput = False
 			Exit Function
@@ -114,8 +114,8 @@ Public Class _StPro2PDMS
 			Exit Function
 		Else
 			' The success message checks whether this log exists, so an old log is removed first.
-			' Replace changes every ".mac" in the path, not just the extension.
-			General.LogFileName = MacFileName.Text.Replace(".mac", ".log")
+			' Only the extension changes, whatever its case; the folders keep their names.
+			General.LogFileName = System.IO.Path.ChangeExtension(MacFileName.Text, ".log")
 			If System.IO.File.Exists(General.LogFileName) = True Then
 				System.IO.File.Delete(General.LogFileName)
 			End If
@@ -218,14 +218,14 @@ Public Class _StPro2PDMS
 	End Sub
 	
 	Private Sub nfilename_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MacFileName.Leave
-		' IndexOf is case-sensitive, so "x.MAC" becomes "x.mac.mac".
-		If (MacFileName.Text.IndexOf(".mac") = -1) And (MacFileName.Text <> "") Then
+		' The extension is found in any case, so "x.MAC" stays as it is.
+		If (VB.LCase(MacFileName.Text).IndexOf(".mac") = -1) And (MacFileName.Text <> "") Then
 			MacFileName.Text = VB.LCase(MacFileName.Text & ".mac")
 		End If
 	End Sub
 	
 	Private Sub staadfilename_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles StaadFilename.Leave
-		If (StaadFilename.Text.IndexOf(".std") = -1) And (StaadFilename.Text <> "") Then
+		If (VB.LCase(StaadFilename.Text).IndexOf(".std") = -1) And (StaadFilename.Text <> "") Then
 			StaadFilename.Text = VB.LCase(StaadFilename.Text & ".std")
 		End If
 	End Sub

@@ -28,15 +28,15 @@ Public Class _Tapered
         DepTopFl = DecodeLength(TStr(4))
         WidBotFl = DecodeLength(TStr(5))
         DepBotFl = DecodeLength(TStr(6))
-        ' Clear depth between flanges subtracts the top flange depth twice; for example, a start
-        ' depth of 500 and a top flange of 20 give 460.
-        DepBetweFill = StDepth - 2 * DepTopFl
+        ' Clear depth between flanges subtracts both flange depths; for example, a start depth of
+        ' 500 with flanges of 20 and 30 gives 450.
+        DepBetweFill = StDepth - DepTopFl - DepBotFl
 
     End Function
 
     Function WriteFile()
         ' UnitWeight, RootRadius and SctnArea are never assigned here, so each is written as 0.
-        Mac.Write("Desparam " & StDepth & " " & WidTopFl & " " & WebTk & " " & DepTopFl & " " & UnitWeight & " " & RootRadius & " " & SctnArea & " " & DepBetweFill & " " & EnDepth & " " & WidTopFl & " " & 0 & " " & 0)
+        Mac.Write("Desparam " & StDepth & " " & WidTopFl & " " & WebTk & " " & DepTopFl & " " & UnitWeight & " " & RootRadius & " " & SctnArea & " " & DepBetweFill & " " & EnDepth & " " & WidBotFl & " " & 0 & " " & 0)
 
     End Function
 

@@ -51,6 +51,11 @@ Public Class ProgramTests
         form.FrameWorkName.Text = ""
         Assert.Null(Transfer(form))
         Assert.Equal({"Please enter Name of the Framework and continue...."}, Messages.ToArray())
+
+        form = Dialog("fields", "FINISH")
+        form.MacFileName.Text = "fields.mac"
+        Assert.Null(Transfer(form))
+        Assert.Equal({"Macfile path does not exists"}, Messages.ToArray())
     End Sub
 
     <Fact>

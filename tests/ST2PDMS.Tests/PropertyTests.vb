@@ -34,4 +34,10 @@ Public Class PropertyTests
         Assert.Equal({"Bangle 90", "spref /AISC-SPEC/W12X26"}, Section(mac, 1).Skip(2).ToArray())
         Assert.Equal({"spref /AISC-SPEC/W12X26"}, Section(mac, 2).Skip(2).ToArray())
     End Sub
+
+    <Fact>
+    Public Sub TaperedSectionKeepsBothFlanges()
+        Dim mac() As String = Transfer("tapered", Frame & "MEMBER PROPERTY" & vbLf & "3 TAPERED 0.5 0.01 0.4 0.2 0.02 0.3 0.03" & vbLf & "FINISH")
+        Assert.Equal("Desparam 500 200 10 20 0 0 0 450 400 300 0 0", Section(mac, 3).Last())
+    End Sub
 End Class

@@ -47,5 +47,19 @@ Public Class TransferTests
             General.CloseDataBase()
         End Try
         Assert.Equal({"The Japanese standard sections are not transfered."}, LogLines())
+
+        ' A catalogue without the standard's table: each lookup shows the error and the transfer goes on.
+        Dim app As String = General.app
+        General.app = Path.Combine(Folder, "nocat")
+        Directory.CreateDirectory(Path.Combine(General.app, "mapping"))
+        File.WriteAllText(Path.Combine(General.app, "mapping", "standardsection.mdb"), "")
+        File.WriteAllText(Path.Combine(General.app, "mapping", "UserDefinedSection.mdb"), "")
+        Try
+            Dim mac() As String = Transfer("nocat", PropertyTests.Frame & "MEMBER PROPERTY" & vbLf & "1 TABLE RA L40404" & vbLf & "FINISH")
+            Assert.Equal(3, Messages.Where(Function(m) m.EndsWith("no such table: American")).Count())
+            Assert.Equal({"Bangle 90"}, Section(mac, 1).Skip(2).ToArray())
+        Finally
+            General.app = app
+        End Try
     End Sub
 End Class
