@@ -272,45 +272,45 @@ Public Class _Process
     End Function
 
     Function CreateNonStandardSctn(ByVal inx As Integer)
-        If sections(inx).NstdScType = 20 Then
+        If sections(inx).NstdScType = TAPERED Then
             Mac.Write("spref " & GetUserDefinedSec("TAPERED"))
         End If
 
-        If sections(inx).NstdScType = 30 Then
+        If sections(inx).NstdScType = CIRCLE Then
             Mac.Write("spref " & GetUserDefinedSec("CIRCLE"))
         End If
 
-        If sections(inx).NstdScType = 40 Then
+        If sections(inx).NstdScType = BOX Then
             Mac.Write("spref " & GetUserDefinedSec("BOX"))
         End If
 
-        If sections(inx).NstdScType = 50 Then
+        If sections(inx).NstdScType = TEE_Nonstandard Then
             Mac.Write("spref " & GetUserDefinedSec("TEE"))
         End If
 
-        If sections(inx).NstdScType = 60 Then
+        If sections(inx).NstdScType = TRAPEZ Then
             Mac.Write("spref " & GetUserDefinedSec("TRAPEZ"))
         End If
 
-        ' Type 70 selects its reference by TaperedPris 1 to 6. Any other value writes no spref.
-        If sections(inx).NstdScType = 70 Then
+        ' TAPEREDTUBE selects its reference by TaperedPris ROUND to SQU. Any other value writes no spref.
+        If sections(inx).NstdScType = TAPEREDTUBE Then
             Select Case sections(inx).TaperedPris
-                Case 1
+                Case ROUND
                     Mac.Write("spref " & GetUserDefinedSec("ROUND"))
-                Case 2
+                Case HDC
                     Mac.Write("spref " & GetUserDefinedSec("HDC"))
-                Case 3
+                Case DOD
                     Mac.Write("spref " & GetUserDefinedSec("DOD"))
-                Case 4
+                Case OCT
                     Mac.Write("spref " & GetUserDefinedSec("OCT"))
-                Case 5
+                Case HEX
                     Mac.Write("spref " & GetUserDefinedSec("HEX"))
-                Case 6
+                Case SQU
                     Mac.Write("spref " & GetUserDefinedSec("SQU"))
             End Select
         End If
-        ' Type 100 writes no geometry from NonStdSctn.
-        If sections(inx).NstdScType <> 100 Then
+        ' GENER writes no geometry from NonStdSctn.
+        If sections(inx).NstdScType <> GENER Then
             sections(inx).NonStdSctn.WriteFile()
         End If
 
@@ -376,14 +376,14 @@ Public Class _Process
 
         End If
 
-        If sections(inx).NstdScType = 20 Then
+        If sections(inx).NstdScType = TAPERED Then
             Dim Vertical As Boolean = VerticalAxis(inx)
             If Vertical Then
                 sections(inx).Beta += 90
             End If
         End If
 
-        If sections(inx).NstdScType = 50 Then
+        If sections(inx).NstdScType = TEE_Nonstandard Then
             Dim Vertical As Boolean = VerticalAxis(inx)
             If Vertical Then
                 sections(inx).Beta -= 90
@@ -444,38 +444,38 @@ Public Class _Process
         If Sctype = "ANGLE" Then
 
             If Zvertical = True And Vertical = True Then
-                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / 3.141592654 - 180
+                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / PI - 180
             End If
 
             If Zvertical = True And Vertical = False Then
-                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / 3.141592654 - 270
+                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / PI - 270
             End If
 
             If Zvertical = False And Vertical = True Then
-                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / 3.141592654
+                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / PI
             End If
 
             If Zvertical = False And Vertical = False Then
-                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / 3.141592654 - 90
+                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / PI - 90
             End If
         End If
 
         If sections(inx).RA = "RA" Then
 
             If Zvertical = True And Vertical = True Then
-                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / 3.141592654 - 90
+                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / PI - 90
             End If
 
             If Zvertical = True And Vertical = False Then
-                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / 3.141592654 - 180
+                sections(inx).Beta = sections(inx).Beta + 180 * Math.Atan(CDbl(TanAlpha)) / PI - 180
             End If
 
             If Zvertical = False And Vertical = True Then
-                sections(inx).Beta = sections(inx).Beta - 180 * Math.Atan(CDbl(TanAlpha)) / 3.141592654 + 90
+                sections(inx).Beta = sections(inx).Beta - 180 * Math.Atan(CDbl(TanAlpha)) / PI + 90
             End If
 
             If Zvertical = False And Vertical = False Then
-                sections(inx).Beta += 180 * Math.Atan(CDbl(TanAlpha)) / 3.141592654
+                sections(inx).Beta += 180 * Math.Atan(CDbl(TanAlpha)) / PI
             End If
         End If
 
