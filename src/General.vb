@@ -209,9 +209,7 @@ Module General
         Dim commandline As String = Command()
         ' Splitting on single spaces gives empty entries for repeated spaces; an empty command
         ' line still yields one element, so arguments(0) always exists.
-        Dim cArray() As String = commandline.Split(Delim.ToCharArray())
-
-        Return cArray
+        Return commandline.Split(Delim.ToCharArray())
 
     End Function
 
@@ -302,8 +300,7 @@ Module General
     Public Function DecodeLength(ByVal x As String) As Single
         Try
             ' Lunit must be 0 to 6; e.g. "2.5" in METER gives 2500, and "1.5" in FEET gives 457.2.
-            Dim il As Double = Convert.ToDouble(x) * LengthConv(Lunit)
-            Return Math.Round(il, 3)
+            Return Math.Round(Convert.ToDouble(x) * LengthConv(Lunit), 3)
         Catch ex As Exception
             ' After the message the function returns 0.
             ShowError("Invalid length " + x + vbNewLine + "Error in Line " + linenumber.ToString + vbNewLine + Line)
@@ -313,8 +310,7 @@ Module General
     'This function decodes a string to a integer 
     Public Function DecodeInteger(ByVal x As String) As Int32
         Try
-            Dim il As Int32 = Convert.ToInt32(x)
-            Return il
+            Return Convert.ToInt32(x)
         Catch ex As Exception
             ' After the message the function returns 0.
             ShowError("Invalid number " + x + vbNewLine + "Error in Line " + linenumber.ToString + vbNewLine + Line)
@@ -336,8 +332,7 @@ Module General
             ReDim Preserve StrArray(ArCnt)
             Do While j <= Len(StrVal)
                 If Mid(StrVal, j, 1) <> Delimiter Then
-                    Dim w As Char = Mid(StrVal, j, 1)
-                    StrArray(ArCnt) = StrArray(ArCnt) + w
+                    StrArray(ArCnt) = StrArray(ArCnt) + Mid(StrVal, j, 1)
                     j = j + 1
                 End If
                 ' Runs of delimiters count as one split, so "  12  34" gives {"12","34"}; trailing

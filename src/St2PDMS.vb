@@ -46,9 +46,9 @@ Public Class _Panels
             If i = 3 And General.shells(index).FlagQuadrilat = False Then
                 Exit Sub
             End If
-            VertexPos.x = General.nodes(General.shells(index).Jtnum(CInt(i))).x - General.shells(index).Thickness / 2 * DirZ.x
-            VertexPos.y = General.nodes(General.shells(index).Jtnum(CInt(i))).y - General.shells(index).Thickness / 2 * DirZ.y
-            VertexPos.z = General.nodes(General.shells(index).Jtnum(CInt(i))).z - General.shells(index).Thickness / 2 * DirZ.z
+            VertexPos.x = General.nodes(General.shells(index).Jtnum(i)).x - General.shells(index).Thickness / 2 * DirZ.x
+            VertexPos.y = General.nodes(General.shells(index).Jtnum(i)).y - General.shells(index).Thickness / 2 * DirZ.y
+            VertexPos.z = General.nodes(General.shells(index).Jtnum(i)).z - General.shells(index).Thickness / 2 * DirZ.z
             If General.shells(index).FlagQuadrilat = False Then
                 VertexPos.z = TriNewZDir(VertexPos.z, index)
             End If
@@ -112,14 +112,10 @@ Public Class _Panels
     End Function
     'sign of vertexzpos changes in case of negative z direction
     Public Function TriNewZDir(ByVal val As Double, ByVal ShellInx As Double) As Double
-        ' A leading minus in the text form marks a negative normal z. val is the vertex's own z,
-        ' already moved half a thickness against the unit normal, so there half the thickness is
-        ' added instead of subtracted: node z 5 with thickness 2 and a normal straight down gives 6.
-        If CStr(DirZ.z).IndexOf("-") = 0 Then
-            TriNewZDir = val
-        Else
-            TriNewZDir = val
-        End If
+        ' val is the vertex's own z, already moved half a thickness against the unit normal, so it
+        ' stands as it is; with a normal pointing down half the thickness is added: node z 5 with
+        ' thickness 2 and a normal straight down gives 6.
+        TriNewZDir = val
     End Function
 End Class
 Public Class _PolyHedron

@@ -632,11 +632,7 @@ Public Class _Process
     ''' </summary>
     Function GetLength(ByVal PosS, ByVal PosE) As Double
 
-        Dim Length As Double
-
-        Length = Math.Sqrt((PosE.x - PosS.x) ^ 2 + (PosE.y - PosS.y) ^ 2 + (PosE.z - PosS.z) ^ 2)
-
-        GetLength = Length
+        GetLength = Math.Sqrt((PosE.x - PosS.x) ^ 2 + (PosE.y - PosS.y) ^ 2 + (PosE.z - PosS.z) ^ 2)
 
     End Function
 
