@@ -27,9 +27,6 @@ Public Class _Panels
         CenPos.x = General.nodes(General.shells(ShellInx).Jtnum(0)).x - General.shells(ShellInx).Thickness / 2 * DirZ.x
         CenPos.y = General.nodes(General.shells(ShellInx).Jtnum(0)).y - General.shells(ShellInx).Thickness / 2 * DirZ.y
         CenPos.z = General.nodes(General.shells(ShellInx).Jtnum(0)).z - General.shells(ShellInx).Thickness / 2 * DirZ.z
-        If General.shells(ShellInx).FlagQuadrilat = False Then
-            CenPos.z = TriNewZDir(CenPos.z, ShellInx)
-        End If
 
         General.Mac.Write("POS E " & CenPos.x & " N " & CenPos.y & " U " & CenPos.z & " wrt /*")
         General.Mac.Write("NEW PLOOP")
@@ -49,9 +46,6 @@ Public Class _Panels
             VertexPos.x = General.nodes(General.shells(index).Jtnum(i)).x - General.shells(index).Thickness / 2 * DirZ.x
             VertexPos.y = General.nodes(General.shells(index).Jtnum(i)).y - General.shells(index).Thickness / 2 * DirZ.y
             VertexPos.z = General.nodes(General.shells(index).Jtnum(i)).z - General.shells(index).Thickness / 2 * DirZ.z
-            If General.shells(index).FlagQuadrilat = False Then
-                VertexPos.z = TriNewZDir(VertexPos.z, index)
-            End If
             General.Mac.Write("NEW PAVE POS " & VertexPosition(VertexPos))
         Next
     End Sub
@@ -109,13 +103,6 @@ Public Class _Panels
     Public Function Conv3Deci(ByVal val As Double) As Double
         ' Math.Round uses round-half-to-even at midpoints.
         Conv3Deci = Math.Round(val, 3)
-    End Function
-    'sign of vertexzpos changes in case of negative z direction
-    Public Function TriNewZDir(ByVal val As Double, ByVal ShellInx As Double) As Double
-        ' val is the vertex's own z, already moved half a thickness against the unit normal, so it
-        ' stands as it is; with a normal pointing down half the thickness is added: node z 5 with
-        ' thickness 2 and a normal straight down gives 6.
-        TriNewZDir = val
     End Function
 End Class
 Public Class _PolyHedron
